@@ -77,7 +77,7 @@ Public Class frmMain
                             "画像ファイルのみの利用になります。", _
                            MsgBoxStyle.Exclamation, _
                            "エラー")
-                    Exit Sub
+                    GoTo ShowDisplay
                 End Try
 
                 'ビデオカメラが準備できるまでちょっと待つ
@@ -95,7 +95,7 @@ Public Class frmMain
                            "画像ファイルのみの利用になります。", _
                            MsgBoxStyle.Exclamation, _
                            "エラー")
-                    Exit Sub
+                    GoTo ShowDisplay
                 End Try
                 ' Set only after open and a first grab both succeed, so FormClosed closes only a
                 ' device that really opened.
@@ -107,6 +107,7 @@ Public Class frmMain
             End
         End If
         ' The display must be created before anything is drawn on it.
+ShowDisplay:
         AxFvxDisplayEx1.CreateDisplay()
         AxFvxDisplayEx1.DrawImage(AxFvxImage1.GetOcx())
 
