@@ -53,7 +53,7 @@ Namespace AxFVXCOMROILib
                 Dialog.Controls.AddRange(New Control() {OK, Cancel})
                 Dialog.AcceptButton = OK
                 Dialog.CancelButton = Cancel
-                If Dialog.ShowDialog() = DialogResult.OK Then
+                If Dialog.ShowDialog(FindForm()) = DialogResult.OK Then
                     m_Rect = New FVDATASLib.FvRectangleClass With {.xs = Fields(0).Value, .ys = Fields(1).Value, .xe = Fields(2).Value, .ye = Fields(3).Value}
                     Result = 1
                 Else
