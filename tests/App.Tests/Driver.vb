@@ -1,13 +1,14 @@
 ''' <summary>
 ''' Plays the user: answers each modal dialog that opens with the next queued answer, and closes
 ''' message boxes, keeping their text. Runs from a timer on the test's thread, whose modal loops
-''' drive it.
+''' drive it. An answer is given again on each tick while its dialog stays open and on top, so one
+''' that isn't ready yet waits; a dialog still open after ten seconds is cancelled and noted.
 ''' </summary>
 Public Class Driver
     Implements IDisposable
 
     Private ReadOnly Answers As New Queue(Of Action(Of Form))
-    Private ReadOnly Seen As New HashSet(Of Form)
+    Private ReadOnly Answering As New Dictionary(Of Form, Tuple(Of Action(Of Form), Date))
     Private WithEvents Ticker As New Timer With {.Interval = 50, .Enabled = True}
     Public ReadOnly Messages As New List(Of String)
 
@@ -20,32 +21,60 @@ Public Class Driver
     End Sub
 
     Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
-        For Each Dialog In Application.OpenForms.Cast(Of Form).ToList()
-            If Not Dialog.Modal OrElse Not Dialog.Visible OrElse Not Seen.Add(Dialog) Then Continue For
-            AddHandler Dialog.VisibleChanged, Sub() Seen.Remove(Dialog)
-            Dim Text = Dialog.GetType().GetField("msgbox_text", Flags)
-            If Text IsNot Nothing Then
-                Messages.Add(CStr(Text.GetValue(Dialog)))
-                Dialog.DialogResult = DialogResult.OK
-            ElseIf Answers.Count > 0 Then
-                Answers.Dequeue()(Dialog)
-            Else
-                Messages.Add("unexpected dialog " & Dialog.Text)
+        Ticker.Enabled = False
+        Dim Shown = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList()
+        For Each Dialog In Shown
+            Dim Given As Tuple(Of Action(Of Form), Date) = Nothing
+            If Not Answering.TryGetValue(Dialog, Given) Then
+                Given = Tuple.Create(NextAnswer(Dialog), Now.AddSeconds(10))
+                Answering(Dialog) = Given
+                AddHandler Dialog.VisibleChanged, Sub() Answering.Remove(Dialog)
+            ElseIf Dialog IsNot Shown.Last() Then
+                Continue For
+            ElseIf Now > Given.Item2 Then
+                Messages.Add("unanswered dialog " & Dialog.Text)
                 Dialog.DialogResult = DialogResult.Cancel
+                Continue For
             End If
+            Given.Item1.Invoke(Dialog)
         Next
+        Ticker.Enabled = True
     End Sub
+
+    Private Function NextAnswer(Dialog As Form) As Action(Of Form)
+        Dim Text = Dialog.GetType().GetField("msgbox_text", Flags)
+        If Text IsNot Nothing Then
+            Messages.Add(CStr(Text.GetValue(Dialog)))
+            Return Sub(d) d.DialogResult = DialogResult.OK
+        ElseIf Answers.Count > 0 Then
+            Return Answers.Dequeue()
+        End If
+        Messages.Add("unexpected dialog " & Dialog.Text)
+        Return Sub(d) d.DialogResult = DialogResult.Cancel
+    End Function
 
     ''' <summary>Presses the named button.</summary>
     Public Shared Function Click(Name As String) As Action(Of Form)
         Return Sub(Dialog) CType(Dialog.Controls.Find(Name, True)(0), Button).PerformClick()
     End Function
 
-    ''' <summary>Types the path into the file dialog and presses its Open or Save button.</summary>
+    ''' <summary>Types the path into the file dialog and presses its Open or Save button, once the
+    ''' dialog is ready. Mono's file dialog lists the folder on one thread, then makes thumbnails on
+    ''' another that waits for the dialog while holding a lock that closing the dialog takes; so the
+    ''' answer waits for the listing, and presses the button holding that lock.</summary>
     Public Shared Function Choose(Path As String) As Action(Of Form)
         Return Sub(Dialog)
-                   Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
-                   Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                   Dim View = Dialog.Controls.OfType(Of ListView)().First()
+                   If CType(Member(Member(View, "vfs"), "worker"), Threading.Thread).IsAlive Then Return
+                   Application.DoEvents()
+                   Dim Thumbnails = Member(View, "thumbCreator")
+                   If Thumbnails Is Nothing OrElse Not Threading.Monitor.TryEnter(Member(Thumbnails, "lockobject")) Then Return
+                   Try
+                       Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+                       Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                   Finally
+                       Threading.Monitor.Exit(Member(Thumbnails, "lockobject"))
+                   End Try
                End Sub
     End Function
 

@@ -11,13 +11,15 @@ namespace BoxEdge.Tests
 {
     /// <summary>
     /// Plays the user: answers each modal dialog that opens with the next queued answer, and closes
-    /// message boxes, keeping their text. Runs from a timer on the test's thread.
+    /// message boxes, keeping their text. Runs from a timer on the test's thread. An answer is given
+    /// again on each tick while its dialog stays open and on top, so one that isn't ready yet waits;
+    /// a dialog still open after ten seconds is cancelled and noted.
     /// </summary>
     public class Driver : IDisposable
     {
         private const BindingFlags Flags = BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic;
         private readonly Queue<Action<Form>> m_answers = new Queue<Action<Form>>();
-        private readonly HashSet<Form> m_seen = new HashSet<Form>();
+        private readonly Dictionary<Form, Tuple<Action<Form>, DateTime>> m_answering = new Dictionary<Form, Tuple<Action<Form>, DateTime>>();
         private readonly Timer m_ticker = new Timer { Interval = 50 };
         public readonly List<string> Messages = new List<string>();
 
@@ -33,11 +35,11 @@ namespace BoxEdge.Tests
                 m_answers.Enqueue(answer);
         }
 
-        /// <summary>Runs the message loop until every queued answer is given.</summary>
+        /// <summary>Runs the message loop until every queued answer is given and taken.</summary>
         public void Pump()
         {
             DateTime deadline = DateTime.Now.AddSeconds(20);
-            while (m_answers.Count > 0 && DateTime.Now < deadline)
+            while ((m_answers.Count > 0 || m_answering.Count > 0) && DateTime.Now < deadline)
             {
                 Application.DoEvents();
                 System.Threading.Thread.Sleep(10);
@@ -47,25 +49,41 @@ namespace BoxEdge.Tests
 
         private void Tick(object sender, EventArgs e)
         {
-            foreach (Form dialog in Application.OpenForms.Cast<Form>().ToList())
+            m_ticker.Stop();
+            List<Form> shown = Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList();
+            foreach (Form dialog in shown)
             {
-                if (!dialog.Modal || !dialog.Visible || !m_seen.Add(dialog))
+                Tuple<Action<Form>, DateTime> given;
+                if (!m_answering.TryGetValue(dialog, out given))
+                {
+                    m_answering[dialog] = given = Tuple.Create(NextAnswer(dialog), DateTime.Now.AddSeconds(10));
+                    dialog.VisibleChanged += (s, a) => m_answering.Remove(dialog);
+                }
+                else if (dialog != shown.Last())
                     continue;
-                dialog.VisibleChanged += (s, a) => m_seen.Remove(dialog);
-                FieldInfo text = dialog.GetType().GetField("msgbox_text", Flags);
-                if (text != null)
+                else if (DateTime.Now > given.Item2)
                 {
-                    Messages.Add((string)text.GetValue(dialog));
-                    dialog.DialogResult = DialogResult.OK;
-                }
-                else if (m_answers.Count > 0)
-                    m_answers.Dequeue()(dialog);
-                else
-                {
-                    Messages.Add("unexpected dialog " + dialog.Text);
+                    Messages.Add("unanswered dialog " + dialog.Text);
                     dialog.DialogResult = DialogResult.Cancel;
+                    continue;
                 }
+                given.Item1(dialog);
             }
+            m_ticker.Start();
+        }
+
+        private Action<Form> NextAnswer(Form dialog)
+        {
+            FieldInfo text = dialog.GetType().GetField("msgbox_text", Flags);
+            if (text != null)
+            {
+                Messages.Add((string)text.GetValue(dialog));
+                return d => d.DialogResult = DialogResult.OK;
+            }
+            if (m_answers.Count > 0)
+                return m_answers.Dequeue();
+            Messages.Add("unexpected dialog " + dialog.Text);
+            return d => d.DialogResult = DialogResult.Cancel;
         }
 
         public static Action<Form> Click(string name)
@@ -83,13 +101,30 @@ namespace BoxEdge.Tests
             };
         }
 
-        /// <summary>Types the path into the file dialog and presses its Open or Save button.</summary>
+        /// <summary>Types the path into the file dialog and presses its Open or Save button, once the
+        /// dialog is ready. Mono's file dialog lists the folder on one thread, then makes thumbnails on
+        /// another that waits for the dialog while holding a lock that closing the dialog takes; so the
+        /// answer waits for the listing, and presses the button holding that lock.</summary>
         public static Action<Form> Choose(string path)
         {
             return dialog =>
             {
-                dialog.Controls.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
-                dialog.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save").PerformClick();
+                ListView view = dialog.Controls.OfType<ListView>().First();
+                if (Get<System.Threading.Thread>(Get<object>(view, "vfs"), "worker").IsAlive)
+                    return;
+                Application.DoEvents();
+                object thumbnails = Get<object>(view, "thumbCreator");
+                if (thumbnails == null || !System.Threading.Monitor.TryEnter(Get<object>(thumbnails, "lockobject")))
+                    return;
+                try
+                {
+                    dialog.Controls.OfType<ComboBox>().First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+                    dialog.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save").PerformClick();
+                }
+                finally
+                {
+                    System.Threading.Monitor.Exit(Get<object>(thumbnails, "lockobject"));
+                }
             };
         }
 
