@@ -1,6 +1,7 @@
 ' Stand-in for the ActiveX video (camera) control. There is no camera: the config file's line
 ' "Image=<path of a .bmp>" names the frame that this camera delivers, read anew at each grab.
-' A relative path is taken from the config file's folder.
+' A relative path is taken from the config file's folder. The frame size is learned when the
+' camera opens and at each good read.
 Namespace AxFVXCOMVIDEOLib
 
     Public Class AxFvxVideo
@@ -11,6 +12,7 @@ Namespace AxFVXCOMVIDEOLib
         Private Const ERR_CLOSED As Integer = 2003
 
         Private m_FramePath As String
+        Private m_Width, m_Height As Integer
 
         Public Property VideoConfFile As String = ""
 
@@ -31,11 +33,11 @@ Namespace AxFVXCOMVIDEOLib
             ReadFrame(0, 0)
         End Sub
 
-        ''' <summary>Sizes the image to the camera's frame.</summary>
+        ''' <summary>Sizes the image to the camera's frame size, without reading a frame.</summary>
         Public Sub ChangeImageSize(ByVal Image As Object)
-            Dim Width, Height As Integer
-            ReadFrame(Width, Height)
-            CType(Image, AxFVXCOMIMAGELib.AxFvxImage).ResizeImage(Width, Height)
+            If m_FramePath Is Nothing Then Fail(ERR_CLOSED, "The device is not open.")
+            CType(Image, AxFVXCOMIMAGELib.AxFvxImage).ResizeImage(m_Width, m_Height)
+            Succeed()
         End Sub
 
         ''' <summary>Copies the camera's current frame into the image.</summary>
@@ -57,6 +59,8 @@ Namespace AxFVXCOMVIDEOLib
             Catch ex As Exception
                 Fail(ERR_FRAME, ex.Message)
             End Try
+            m_Width = Width
+            m_Height = Height
             Succeed()
             Return Grey
         End Function

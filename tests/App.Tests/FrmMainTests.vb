@@ -95,9 +95,13 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub GrabShowsTheCamerasNewFrame()
+    Public Sub GrabShowsTheCamerasNewFrameOrReportsAnUnreadableOne()
         Dim Frame = Square()
         Dim Main = Start(Frame)
+        IO.File.Delete(Frame)
+        Press(Main, "btnGrab")
+        Assert.Equal("ビデオの取込に失敗しました｡ErrCode=2002", Ui.Messages.Single())
+
         Driver.MakeImage(Frame, 320, 240, 0, 0, 10, 10)
         Press(Main, "btnGrab")
         Assert.Equal(320, Driver.Member(Ctl(Main, "AxFvxImage1"), "ImageWidth"))
