@@ -121,8 +121,13 @@ namespace FVIL.Edge
                 return null;
             while (peak + 1 < count && response[peak + 1] > response[peak])
                 peak++;
+            // A flat top (a clean step gives Len + 1 equal responses) peaks at its middle.
+            int top = peak;
+            while (top + 1 < count && response[top + 1] == response[peak])
+                top++;
+            double middle = (peak + top) / 2.0;
             double weight = 0, place = 0;
-            for (int i = Math.Max(0, peak - Around); i <= Math.Min(count - 1, peak + Around); i++)
+            for (int i = Math.Max(0, (int)Math.Ceiling(middle - Around)); i <= Math.Min(count - 1, (int)Math.Floor(middle + Around)); i++)
                 if (response[i] > 0)
                 {
                     weight += response[i];

@@ -37,18 +37,24 @@ namespace FVIL.Forms
             ScrollBarV.ValueChanged += (s, e) => Invalidate();
         }
 
+        /// <summary>The area the image is shown in: the view inside its scroll bars.</summary>
+        private Size Area
+        {
+            get { return new Size(Width - ScrollBarV.Width, Height - ScrollBarH.Height); }
+        }
+
         /// <summary>Sets the magnification at which the whole image fits the view.</summary>
         public void FitImageSize()
         {
             if (Image != null && Image.HorzSize > 0)
-                Display.Magnification = Math.Min((double)Width / Image.HorzSize, (double)Height / Image.VertSize);
+                Display.Magnification = Math.Min((double)Area.Width / Image.HorzSize, (double)Area.Height / Image.VertSize);
         }
 
         public override void Refresh()
         {
             int w = Image == null ? 0 : Image.HorzSize, h = Image == null ? 0 : Image.VertSize;
-            ScrollBarH.Maximum = Math.Max(0, (int)Math.Ceiling(w * Display.Magnification) - Width);
-            ScrollBarV.Maximum = Math.Max(0, (int)Math.Ceiling(h * Display.Magnification) - Height);
+            ScrollBarH.Maximum = Math.Max(0, (int)Math.Ceiling(w * Display.Magnification) - Area.Width);
+            ScrollBarV.Maximum = Math.Max(0, (int)Math.Ceiling(h * Display.Magnification) - Area.Height);
             base.Refresh();
         }
 

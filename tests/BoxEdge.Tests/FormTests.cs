@@ -250,13 +250,14 @@ namespace BoxEdge.Tests
             CFviImageView view = Get<CFviImageView>(form, "cFviImageView1");
             Press(form, "buttonPlus");
             Assert.Equal(1.5, view.Display.Magnification);
+            Assert.Equal(new[] { view.ScrollBarV.Left, view.ScrollBarH.Top }, new[] { 768 - view.ScrollBarH.Maximum, 720 - view.ScrollBarV.Maximum });
             Press(form, "buttonMag1");
             Assert.Equal(1, view.Display.Magnification);
             for (int i = 0; i < 3; i++)
                 Press(form, "buttonMinus");
             Assert.Equal(0.1, view.Display.Magnification);
             Press(form, "buttonFit");
-            Assert.Equal(Math.Min(view.Width / 512.0, view.Height / 480.0), view.Display.Magnification);
+            Assert.Equal(Math.Min(view.ScrollBarV.Left / 512.0, view.ScrollBarH.Top / 480.0), view.Display.Magnification);
             Get<CheckBox>(form, "checkBoxAscope").Checked = true;
             Assert.True(view.Display.OverlayAscope.Active);
             Get<CheckBox>(form, "checkBoxAscope").Checked = false;
@@ -295,15 +296,16 @@ namespace BoxEdge.Tests
         }
 
         [Theory]
-        [InlineData(1, 0, 149.5, 187.5, 3)]
-        [InlineData(0, 0, 349.5, 187.5, 3)]
-        [InlineData(2, 1, 349.5, 187.5, 3)]
-        [InlineData(1, 1, 349.5, 187.5, 3)]
-        [InlineData(1, 2, 150, 179.5, 4)]
-        [InlineData(1, 3, 150, 289.5, 4)]
-        public void EdgePolarityAndScanDirectionChooseTheFirstEdge(int polarity, int scan, double x, double y, int count)
+        [InlineData(1, 0, 149.5, 187.5, 3, 4)]
+        [InlineData(0, 0, 349.5, 187.5, 3, 0)]
+        [InlineData(2, 1, 349.5, 187.5, 3, 0)]
+        [InlineData(1, 1, 349.5, 187.5, 3, 4)]
+        [InlineData(1, 2, 150, 179.5, 4, 0)]
+        [InlineData(1, 3, 150, 289.5, 4, 0)]
+        public void EdgePolarityAndScanDirectionChooseTheFirstEdge(int polarity, int scan, double x, double y, int count, int len)
         {
             Form_BOX_EDGE_SAMPLE form = StartWithImage();
+            Get<NumericUpDown>(form, "numericUpDownLen").Value = len;
             Get<ComboBox>(form, "comboBoxEdgeDirection").SelectedIndex = polarity;
             Commit(form, "comboBoxScanDirection", scan);
             Press(form, "buttonDetection");
