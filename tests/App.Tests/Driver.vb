@@ -68,12 +68,14 @@ Public Class Driver
                    If CType(Member(Member(View, "vfs"), "worker"), Threading.Thread).IsAlive Then Return
                    Application.DoEvents()
                    Dim Thumbnails = Member(View, "thumbCreator")
-                   If Thumbnails Is Nothing OrElse Not Threading.Monitor.TryEnter(Member(Thumbnails, "lockobject")) Then Return
+                   If Thumbnails Is Nothing Then Return
+                   Dim ThumbnailLock = Member(Thumbnails, "lockobject")
+                   If Not Threading.Monitor.TryEnter(ThumbnailLock) Then Return
                    Try
                        Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
                        Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
                    Finally
-                       Threading.Monitor.Exit(Member(Thumbnails, "lockobject"))
+                       Threading.Monitor.Exit(ThumbnailLock)
                    End Try
                End Sub
     End Function

@@ -114,7 +114,10 @@ namespace BoxEdge.Tests
                     return;
                 Application.DoEvents();
                 object thumbnails = Get<object>(view, "thumbCreator");
-                if (thumbnails == null || !System.Threading.Monitor.TryEnter(Get<object>(thumbnails, "lockobject")))
+                if (thumbnails == null)
+                    return;
+                object thumbnailLock = Get<object>(thumbnails, "lockobject");
+                if (!System.Threading.Monitor.TryEnter(thumbnailLock))
                     return;
                 try
                 {
@@ -123,7 +126,7 @@ namespace BoxEdge.Tests
                 }
                 finally
                 {
-                    System.Threading.Monitor.Exit(Get<object>(thumbnails, "lockobject"));
+                    System.Threading.Monitor.Exit(thumbnailLock);
                 }
             };
         }
