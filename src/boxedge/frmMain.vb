@@ -79,6 +79,8 @@ Public Class frmMain
                            "エラー")
                     GoTo ShowDisplay
                 End Try
+                ' Set once the device opens, so FormClosed closes it even when the first grab fails.
+                m_blnVideoOpened = True
 
                 'ビデオカメラが準備できるまでちょっと待つ
                 Call Thread.Sleep(350)
@@ -97,9 +99,6 @@ Public Class frmMain
                            "エラー")
                     GoTo ShowDisplay
                 End Try
-                ' Set only after open and a first grab both succeed, so FormClosed closes only a
-                ' device that really opened.
-                m_blnVideoOpened = True
                 btnGrab.Enabled = True
 
             End If
@@ -178,7 +177,7 @@ ShowDisplay:
         OpenFileDialog1.InitialDirectory = m_strDirectory
         OpenFileDialog1.Filter = "bitmap file(*.bmp)|*.bmp"
         OpenFileDialog1.DefaultExt = "*.bmp"
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         If OpenFileDialog1.FileName.Length > 0 Then
             AxFvxFileAccess1.FilePath = OpenFileDialog1.FileName
@@ -218,7 +217,7 @@ ShowDisplay:
 
         SaveFileDialog1.Filter = "bitmap file(*.bmp)|*.bmp"
         SaveFileDialog1.DefaultExt = "*.bmp"
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         If SaveFileDialog1.FileName.Length > 0 Then
             AxFvxFileAccess1.FilePath = SaveFileDialog1.FileName
@@ -483,7 +482,7 @@ ShowDisplay:
         intRet = 0
 
         If (Not Integer.TryParse(txtHLineNum.Text, intBuff)) Or intBuff < 0 Then
-            strErrorMessage = "横本数は0以上の奇数を入力してください" & Chr(13) & Chr(10)
+            strErrorMessage = strErrorMessage & "横本数は0以上の奇数を入力してください" & Chr(13) & Chr(10)
             intRet = -1
         ElseIf (intBuff Mod 2) = 0 Then
             intBuff = intBuff + 1
@@ -494,7 +493,7 @@ ShowDisplay:
         End If
 
         If (Not Integer.TryParse(txtVLineNum.Text, intBuff)) Or intBuff < 0 Then
-            strErrorMessage = "縦本数は0以上の奇数を入力してください" & Chr(13) & Chr(10)
+            strErrorMessage = strErrorMessage & "縦本数は0以上の奇数を入力してください" & Chr(13) & Chr(10)
             intRet = -1
         ElseIf (intBuff Mod 2) = 0 Then
             intBuff = intBuff + 1
@@ -505,13 +504,13 @@ ShowDisplay:
         End If
 
         If (Not Integer.TryParse(txtHPitch.Text, intBuff)) Or intBuff < 1 Then
-            strErrorMessage = "横ピッチは1以上の数を入力してください" & Chr(13) & Chr(10)
+            strErrorMessage = strErrorMessage & "横ピッチは1以上の数を入力してください" & Chr(13) & Chr(10)
             intRet = -1
         Else
             m_intHPitch = intBuff
         End If
         If (Not Integer.TryParse(txtVPitch.Text, intBuff)) Or intBuff < 1 Then
-            strErrorMessage = "縦ピッチは1以上の数を入力してください" & Chr(13) & Chr(10)
+            strErrorMessage = strErrorMessage & "縦ピッチは1以上の数を入力してください" & Chr(13) & Chr(10)
             intRet = -1
         Else
             m_intVPitch = intBuff
@@ -542,7 +541,7 @@ ShowDisplay:
                 AxFvxEdge1.EdgeColor = EDGE_COLOR_TYPE.EDGE_COLOR_NONE
         End Select
 
-        If (intRet <> 0) Then MsgBox(strErrorMessage, vbExclamation, "エラー")
+        If (strErrorMessage <> "") Then MsgBox(strErrorMessage, vbExclamation, "エラー")
 
         ApplyChanges = intRet
 

@@ -61,7 +61,7 @@ Public Class Driver
     ''' <summary>Types the path into the file dialog and presses its Open or Save button, once the
     ''' dialog is ready. Mono's file dialog lists the folder on one thread, then makes thumbnails on
     ''' another that waits for the dialog while holding a lock that closing the dialog takes; so the
-    ''' answer waits for the listing, and presses the button holding that lock.</summary>
+    ''' answer waits for the listing, and presses the button holding that lock. Nothing cancels.</summary>
     Public Shared Function Choose(Path As String) As Action(Of Form)
         Return Sub(Dialog)
                    Dim View = Dialog.Controls.OfType(Of ListView)().First()
@@ -72,8 +72,8 @@ Public Class Driver
                    Dim ThumbnailLock = Member(Thumbnails, "lockobject")
                    If Not Threading.Monitor.TryEnter(ThumbnailLock) Then Return
                    Try
-                       Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
-                       Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+                       If Path IsNot Nothing Then Dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+                       Dialog.Controls.OfType(Of Button)().First(Function(b) If(Path Is Nothing, b.Text = "Cancel", b.Text = "Open" Or b.Text = "Save")).PerformClick()
                    Finally
                        Threading.Monitor.Exit(ThumbnailLock)
                    End Try

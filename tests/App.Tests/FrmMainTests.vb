@@ -12,8 +12,9 @@ Public Class FrmMainTests
         Return IO.Path.Combine(Dir, Name)
     End Function
 
-    ''' <summary>Starts frmMain: accepts the licence and gives a camera config naming Frame, or none.</summary>
-    Private Function Start(Optional Frame As String = Nothing) As boxedge.frmMain
+    ''' <summary>Starts frmMain: accepts the licence and gives a camera config naming Frame, or none.
+    ''' Opening sees the form before it loads.</summary>
+    Private Function Start(Optional Frame As String = Nothing, Optional Opening As Action(Of boxedge.frmMain) = Nothing) As boxedge.frmMain
         Dim Conf = ""
         If Frame IsNot Nothing Then
             Conf = File("cam.txt")
@@ -21,6 +22,7 @@ Public Class FrmMainTests
         End If
         Ui.Answer(Driver.Click("btnYes"), Driver.Fill("btnOK", "txtVideoConfFilePath", Conf))
         Dim Main As New boxedge.frmMain
+        If Opening IsNot Nothing Then Opening(Main)
         Main.Show()
         Return Main
     End Function
@@ -130,6 +132,10 @@ Public Class FrmMainTests
         Ui.Answer(Driver.Choose(File("bad.bmp")))
         Press(Main, "btnLoadImage")
         Assert.Equal("読込みに失敗しました。(ErrCode=3001)", Ui.Messages(1))
+
+        Ui.Answer(Driver.Choose(Nothing))
+        Press(Main, "btnLoadImage")
+        Assert.Equal(2, Ui.Messages.Count)
     End Sub
 
     <Fact>
@@ -142,6 +148,10 @@ Public Class FrmMainTests
             Assert.Equal(Color.FromArgb(50, 50, 50), Saved.GetPixel(200, 235))
             Assert.Equal(Color.FromArgb(200, 200, 200), Saved.GetPixel(100, 235))
         End Using
+        IO.File.Delete(File("saved.bmp"))
+        Ui.Answer(Driver.Choose(Nothing))
+        Press(Main, "btnSaveImage")
+        Assert.False(IO.File.Exists(File("saved.bmp")))
 
         Ui.Answer(Driver.Choose("/proc/saved.bmp"))
         Press(Main, "btnSaveImage")
@@ -246,12 +256,23 @@ Public Class FrmMainTests
         Assert.Equal(New Size(1000 - Display.Left - 20, 700 - Display.Top - 55), Display.Size)
     End Sub
 
-    <Fact>
-    Public Sub ClosingTheWindowClosesTheCamera()
-        Dim Main = Start(Square())
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ClosingTheWindowClosesTheCamera(FirstGrabFails As Boolean)
+        Dim Frame = Square()
+        ' With FirstGrabFails the frame goes once the camera has read it on opening, before the first grab.
+        Dim Main = Start(Frame, Sub(Opening)
+                                    Dim Opened = Ctl(Opening, "AxFvxVideo1")
+                                    If FirstGrabFails Then Call New Threading.Thread(Sub()
+                                                                                         Threading.SpinWait.SpinUntil(Function() CInt(Driver.Member(Opened, "m_Width")) > 0)
+                                                                                         IO.File.Delete(Frame)
+                                                                                     End Sub).Start()
+                                End Sub)
+        Assert.Equal(If(FirstGrabFails, 1, 0), Ui.Messages.Count)
         Dim Video = Ctl(Main, "AxFvxVideo1")
         Main.Close()
-        Assert.ThrowsAny(Of Exception)(Sub() Driver.Invoke(Video, "GrabSync", Ctl(Main, "AxFvxImage1")))
+        Assert.ThrowsAny(Of Exception)(Sub() Driver.Invoke(Video, "ChangeImageSize", Ctl(Main, "AxFvxImage1")))
     End Sub
 
     <Theory>
