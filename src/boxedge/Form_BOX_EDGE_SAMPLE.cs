@@ -133,8 +133,8 @@ namespace BoxEdge
                 try
                 {
                     m_video = FVIL.Video.Function.CreateInstance(m_strIniFilePath);
-                    m_video.ChangeImageSize(m_image);
                     m_flgVideoOpened = true;
+                    m_video.ChangeImageSize(m_image);
                     comboBoxTrigger.SelectedIndex = (int)m_video.Trigger;
                     if(m_video.DeviceType != FVIL.Video.DeviceType.USBMCONT50A)
                     {

@@ -47,9 +47,10 @@ namespace BoxEdge.Tests
             return form;
         }
 
-        private Form_BOX_EDGE_SAMPLE StartWithCamera(string type)
+        private Form_BOX_EDGE_SAMPLE StartWithCamera(string type, bool frame = true)
         {
-            Driver.MakeImage(Temp("frame.bmp"), 512, 480, Square);
+            if (frame)
+                Driver.MakeImage(Temp("frame.bmp"), 512, 480, Square);
             File.WriteAllText(Temp("cam.ini"), "DeviceType=" + type + "\nImage=frame.bmp\n");
             return Start(Driver.Fill("textBoxIniFile", Temp("cam.ini"), "buttonOK"));
         }
@@ -286,11 +287,15 @@ namespace BoxEdge.Tests
             }
         }
 
-        [Fact]
-        public void ClosingTheWindowClosesTheCamera()
+        [Theory]
+        [InlineData(true)]
+        [InlineData(false)]
+        public void ClosingTheWindowClosesTheCamera(bool frameAtStart)
         {
-            Form_BOX_EDGE_SAMPLE form = StartWithCamera("FHC3312");
+            Form_BOX_EDGE_SAMPLE form = StartWithCamera("FHC3312", frameAtStart);
             FVIL.Video.CFviVideo video = Get<FVIL.Video.CFviVideo>(form, "m_video");
+            Assert.Equal(frameAtStart ? 0 : 1, m_ui.Messages.Count);
+            Driver.MakeImage(Temp("frame.bmp"), 8, 8, Square);
             form.Close();
             Assert.Throws<FVIL.CFviException>(() => video.GrabImageSync(new CFviImage()));
         }
