@@ -71,8 +71,7 @@ namespace BELLAZA
 	        double tempyd = point.Y - axis.Y;
 	        if (tempxd != 0 || tempyd != 0)
 			    {
-	            double temp = System.Math.Atan2(tempyd,tempxd);
-	            angle.Radian = temp;
+	            angle.Radian = System.Math.Atan2(tempyd,tempxd);
 	            if (angle.Degree < 0) 
             {
 	                angle = new CFviAngle(360 + angle.Degree);
