@@ -32,7 +32,7 @@ namespace BoxEdge
         private bool m_flgVideoOpened = false;
         private CFviTimeCounter m_timer = new CFviTimeCounter();
         private double msec = 0;
-        private Box_Edge_Sample.Form_BROWSEINI formBroseIni = new Box_Edge_Sample.Form_BROWSEINI();
+        private Box_Edge_Sample.Form_BROWSEINI formBrowseIni = new Box_Edge_Sample.Form_BROWSEINI();
 
         public Form_BOX_EDGE_SAMPLE()
         {
@@ -123,9 +123,9 @@ namespace BoxEdge
         {
             m_strIniFilePath = "";
 
-            if (formBroseIni.ShowDialog(this) == DialogResult.OK)
+            if (formBrowseIni.ShowDialog(this) == DialogResult.OK)
             {
-                m_strIniFilePath = formBroseIni.strIniFilePath;
+                m_strIniFilePath = formBrowseIni.strIniFilePath;
             }
 
             if (m_strIniFilePath.Length > 0)
@@ -160,7 +160,7 @@ namespace BoxEdge
             }
             else
             {
-                if(formBroseIni.UseFileFlg)
+                if(formBrowseIni.UseFileFlg)
                 {
                     buttonGrabOne.Enabled = false;
                 }
@@ -183,7 +183,7 @@ namespace BoxEdge
                 m_overlay.Figures.Clear();
                 listViewResult.Items.Clear();
 
-                formBroseIni.UseFileFlg = false;
+                formBrowseIni.UseFileFlg = false;
 
                 m_video.ChangeImageSize(m_image);
 
@@ -288,7 +288,7 @@ namespace BoxEdge
             m_overlay.Figures.Clear();
             listViewResult.Items.Clear();
 
-            formBroseIni.UseFileFlg = true;
+            formBrowseIni.UseFileFlg = true;
 
             // 画像ファイルを指定
             openFileDialog1.FileName = null;
@@ -333,14 +333,14 @@ namespace BoxEdge
             cFviImageView1.Refresh();
 
             // パラメータセット
-            fnBoxEdgePraramSet();
+            fnBoxEdgeParamSet();
             if (fnBoxEdgeExec() == true)
             {
                 fnResultDisplay();
             }
         }
 
-        private void fnBoxEdgePraramSet()
+        private void fnBoxEdgeParamSet()
         {
             m_boxedge.Box = m_box.ToCFviRectangle();
             m_boxedge.Around = (int)numericUpDownAround.Value;
