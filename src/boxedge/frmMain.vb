@@ -320,7 +320,7 @@ ShowDisplay:
 
     Private Sub btnExecute_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExecute.Click
         Dim ExecTime As Double
-        Dim intLINE As New FvLineSegmentClass       'ライン情報
+        Dim ScanLine As New FvLineSegmentClass       'ライン情報
         Dim posX As Integer
         Dim posY As Integer
         Dim hLineNu_2 As Integer    ' 横本数　/2
@@ -343,29 +343,29 @@ ShowDisplay:
 
         Try
             '横検出
-            intLINE.xs = m_intCenterX
+            ScanLine.xs = m_intCenterX
             ' Integer division: 9 lines give offsets -4 to 4, which is -40 to +40 pixels at pitch
             ' 10.
             hLineNu_2 = (m_intHLineNum \ 2)
             For posY = -hLineNu_2 To hLineNu_2
                 ' Each line is measured in two halves, centre to xe and then centre to xs, so the
                 ' two sides get separate results.
-                intLINE.xe = m_EdgeScanBox.xe
-                intLINE.ys = m_intCenterY + m_intHPitch * posY
-                intLINE.ye = intLINE.ys
+                ScanLine.xe = m_EdgeScanBox.xe
+                ScanLine.ys = m_intCenterY + m_intHPitch * posY
+                ScanLine.ye = ScanLine.ys
                 '有効な検出線位置とする
-                If m_EdgeScanBox.ys <= intLINE.ys And m_EdgeScanBox.ye >= intLINE.ys Then
+                If m_EdgeScanBox.ys <= ScanLine.ys And m_EdgeScanBox.ye >= ScanLine.ys Then
                     ' Callback Functionにて結果を通知する
-                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), intLINE, Result)
+                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), ScanLine, Result)
                     If Result >= 1 Then
                         ' 結果を取得する
                         AxFvxEdge1.GetResult(0, EdgeResult)
                         AxFvxDisplayEx1.DrawData(0, EdgeResult)
                     End If
 
-                    intLINE.xe = m_EdgeScanBox.xs
+                    ScanLine.xe = m_EdgeScanBox.xs
                     ' Callback Functionにて結果を通知する
-                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), intLINE, Result)
+                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), ScanLine, Result)
                     If Result >= 1 Then
                         ' 結果を取得する
                         AxFvxEdge1.GetResult(0, EdgeResult)
@@ -375,26 +375,26 @@ ShowDisplay:
             Next
 
             '縦検出
-            intLINE.ys = m_intCenterY
+            ScanLine.ys = m_intCenterY
             vLineNu_2 = (m_intVLineNum \ 2)
             For posX = -vLineNu_2 To vLineNu_2
                 ' Vertical lines use the same offsets, centre to ye first and then centre to ys.
-                intLINE.xs = m_intCenterX + m_intVPitch * posX
-                intLINE.xe = intLINE.xs
-                intLINE.ye = m_EdgeScanBox.ye
+                ScanLine.xs = m_intCenterX + m_intVPitch * posX
+                ScanLine.xe = ScanLine.xs
+                ScanLine.ye = m_EdgeScanBox.ye
                 '有効な検出線位置とする
-                If m_EdgeScanBox.xs <= intLINE.xs And m_EdgeScanBox.xe >= intLINE.xs Then
+                If m_EdgeScanBox.xs <= ScanLine.xs And m_EdgeScanBox.xe >= ScanLine.xs Then
                     ' Callback Functionにて結果を通知する
-                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), intLINE, Result)
+                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), ScanLine, Result)
                     If Result >= 1 Then
                         ' 結果を取得する
                         AxFvxEdge1.GetResult(0, EdgeResult)
                         AxFvxDisplayEx1.DrawData(0, EdgeResult)
                     End If
 
-                    intLINE.ye = m_EdgeScanBox.ys
+                    ScanLine.ye = m_EdgeScanBox.ys
                     ' Callback Functionにて結果を通知する
-                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), intLINE, Result)
+                    AxFvxEdge1.Execute(AxFvxImage1.GetOcx(), ScanLine, Result)
                     If Result >= 1 Then
                         ' 結果を取得する
                         AxFvxEdge1.GetResult(0, EdgeResult)
@@ -428,42 +428,42 @@ ShowDisplay:
         Dim i As Integer
         Dim hLineNu_2 As Integer    ' 横本数　/2
         Dim vLineNu_2 As Integer    ' 縦本数　/2
-        Dim intLine As New FvLineSegmentClass       'ライン情報
+        Dim ScanLine As New FvLineSegmentClass       'ライン情報
 
         AxFvxDisplayEx1.PenColor = Color.FromArgb(128, 128, 128)
         AxFvxDisplayEx1.DrawData(0, m_EdgeScanBox)
 
-        intLine.xs = m_intCenterX
+        ScanLine.xs = m_intCenterX
         hLineNu_2 = (m_intHLineNum \ 2)
         For i = -hLineNu_2 To hLineNu_2
-            intLine.ys = m_intCenterY + m_intHPitch * i
-            intLine.ye = intLine.ys
+            ScanLine.ys = m_intCenterY + m_intHPitch * i
+            ScanLine.ye = ScanLine.ys
             '横検出線の描画
-            If m_EdgeScanBox.ys <= intLine.ys And m_EdgeScanBox.ye >= intLine.ys Then
-                intLine.xe = m_EdgeScanBox.xe
+            If m_EdgeScanBox.ys <= ScanLine.ys And m_EdgeScanBox.ye >= ScanLine.ys Then
+                ScanLine.xe = m_EdgeScanBox.xe
                 AxFvxDisplayEx1.PenColor = Color.FromArgb(128, 255, 128)
-                AxFvxDisplayEx1.DrawData(0, intLine)
+                AxFvxDisplayEx1.DrawData(0, ScanLine)
 
-                intLine.xe = m_EdgeScanBox.xs
+                ScanLine.xe = m_EdgeScanBox.xs
                 AxFvxDisplayEx1.PenColor = Color.FromArgb(255, 128, 128)
-                AxFvxDisplayEx1.DrawData(0, intLine)
+                AxFvxDisplayEx1.DrawData(0, ScanLine)
             End If
         Next
-        intLine.ys = m_intCenterY
+        ScanLine.ys = m_intCenterY
         vLineNu_2 = (m_intVLineNum \ 2)
         For i = -vLineNu_2 To vLineNu_2
-            intLine.xs = m_intCenterX + m_intVPitch * i
-            intLine.xe = intLine.xs
+            ScanLine.xs = m_intCenterX + m_intVPitch * i
+            ScanLine.xe = ScanLine.xs
             '縦検出線の描画
-            If m_EdgeScanBox.xs <= intLine.xs And m_EdgeScanBox.xe >= intLine.xs Then
+            If m_EdgeScanBox.xs <= ScanLine.xs And m_EdgeScanBox.xe >= ScanLine.xs Then
 
-                intLine.ye = m_EdgeScanBox.ye
+                ScanLine.ye = m_EdgeScanBox.ye
                 AxFvxDisplayEx1.PenColor = Color.FromArgb(255, 255, 128)
-                AxFvxDisplayEx1.DrawData(0, intLine)
+                AxFvxDisplayEx1.DrawData(0, ScanLine)
 
-                intLine.ye = m_EdgeScanBox.ys
+                ScanLine.ye = m_EdgeScanBox.ys
                 AxFvxDisplayEx1.PenColor = Color.FromArgb(128, 255, 255)
-                AxFvxDisplayEx1.DrawData(0, intLine)
+                AxFvxDisplayEx1.DrawData(0, ScanLine)
             End If
         Next
 
