@@ -277,7 +277,6 @@ ShowDisplay:
     Private Sub btnSetScanWnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetScanWnd.Click
         Dim Result As Integer
         Dim PosBuff As Double
-        Dim Point As New FvPointClass
 
         '前回の検索枠
         AxFvxROI1.SetRectangle(m_EdgeScanBox)

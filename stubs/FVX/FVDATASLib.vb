@@ -16,11 +16,6 @@ Namespace FVDATASLib
         Public Property ye As Double Implements FvRectangle.ye
     End Class
 
-    Public Class FvPointClass
-        Public Property x As Double
-        Public Property y As Double
-    End Class
-
     Public Class FvLineSegmentClass
         Public Property xs As Double
         Public Property ys As Double
