@@ -326,7 +326,7 @@ ShowDisplay:
         Dim vLineNu_2 As Integer    ' 縦本数　/2
 
         Dim Result As Integer
-        Dim ErrCode As Integer, ErrCode2 As Integer
+        Dim ErrCode2 As Integer
         Dim EdgeResult As New FvEdgeResultClass
 
         '検出線クリア
